@@ -6,8 +6,6 @@ Imports Belmevel.Lib.Exl
 Public Class ExcelOutputTests
     Inherits TempFolderTest
 
-    Const PrintExcelError As String = "PrintExcelでエラーが発生しました。"
-
     ''' <summary>
     ''' An attribute file as ExcelTest writes it with cell addresses, shortened.
     ''' </summary>
@@ -65,7 +63,7 @@ Public Class ExcelOutputTests
         File.WriteAllText(data, "h^a^b^c" & vbCrLf & "d^1^2^3" & vbCrLf & "f^x" & vbCrLf)
         Dim attr = WriteAttr()
         Dim texts = Capture(Sub() Call New ExcelOutput().PrintExcel(template, tmp, attr, data, 0, "^", 2))
-        Assert.Equal({PrintExcelError}, texts)
+        Assert.Equal({"PrintExcelでエラーが発生しました。"}, texts)
         Assert.False(File.Exists(tmp))
     End Sub
 
