@@ -130,8 +130,15 @@ Public Class ExcelOutput
     ''' Until this runs, the root element stays open and the writer keeps the file.
     ''' </summary>
     Public Sub CloseXmlData()
-        Me.xmlWriter.WriteEndElement()
-        Me.xmlWriter.Close()
+        Try
+            Me.xmlWriter.WriteEndElement()
+            Me.xmlWriter.Close()
+
+        Catch ex As Exception
+            MsgBox("CloseXmlDataでエラーが発生しました。")
+        Finally
+        End Try
+
     End Sub
 #End Region
 
@@ -185,9 +192,11 @@ Public Class ExcelOutput
             orgFileName = orgFileName.Trim()
             tmpFileName = tmpFileName.Trim()
             attr_fileName = attr_fileName.Trim()
-            ' Trimming removes a tab or space delimiter entirely. Only its first character is used
-            ' for splitting.
-            delimiter = delimiter.Trim()
+            ' A tab or space delimiter is kept as it is. Only its first character is used for
+            ' splitting.
+            If delimiter.Trim() <> "" Then
+                delimiter = delimiter.Trim()
+            End If
             If printer IsNot Nothing Then
                 printer = printer.Trim()
             End If

@@ -164,14 +164,17 @@ Public Class ExcelTest
 
             tw.Close()
         End If
+        ' A blank or non-numeric copy count prints one copy, PrintExcel's default.
+        Dim copies As Integer = 1
+        If IsNumeric(TextBox6.Text) Then copies = CInt(TextBox6.Text)
         If RadioButton5.Checked Then
             ' The workbook names are joined to the startup folder, while the attribute and data
-            ' names are passed as typed. CInt fails on a blank or non-numeric copy count.
-            Me.excel.PrintExcel(path & "\" & TextBox4.Text, path & "\" & TextBox5.Text, TextBox2.Text, TextBox3.Text, 0, delimiter, 0, CInt(TextBox6.Text), CStr(ComboBox1.SelectedItem))
+            ' names are passed as typed.
+            Me.excel.PrintExcel(path & "\" & TextBox4.Text, path & "\" & TextBox5.Text, TextBox2.Text, TextBox3.Text, 0, delimiter, 0, copies, CStr(ComboBox1.SelectedItem))
         ElseIf RadioButton6.Checked Then
-            Me.excel.PrintExcel(path & "\" & TextBox4.Text, path & "\" & TextBox5.Text, TextBox2.Text, TextBox3.Text, 0, delimiter, 1, CInt(TextBox6.Text), CStr(ComboBox1.SelectedItem))
+            Me.excel.PrintExcel(path & "\" & TextBox4.Text, path & "\" & TextBox5.Text, TextBox2.Text, TextBox3.Text, 0, delimiter, 1, copies, CStr(ComboBox1.SelectedItem))
         Else
-            Me.excel.PrintExcel(path & "\" & TextBox4.Text, path & "\" & TextBox5.Text, TextBox2.Text, TextBox3.Text, 0, delimiter, 2, CInt(TextBox6.Text), CStr(ComboBox1.SelectedItem))
+            Me.excel.PrintExcel(path & "\" & TextBox4.Text, path & "\" & TextBox5.Text, TextBox2.Text, TextBox3.Text, 0, delimiter, 2, copies, CStr(ComboBox1.SelectedItem))
         End If
 
 
