@@ -166,7 +166,9 @@ Public Class ExcelTest
         End If
         ' A blank or non-numeric copy count prints one copy, PrintExcel's default.
         Dim copies As Integer = 1
-        If IsNumeric(TextBox6.Text) Then copies = CInt(TextBox6.Text)
+        If IsNumeric(TextBox6.Text) Then
+            copies = CInt(TextBox6.Text)
+        End If
         If RadioButton5.Checked Then
             ' The workbook names are joined to the startup folder, while the attribute and data
             ' names are passed as typed.
