@@ -371,8 +371,8 @@ Public Class ExcelOutput
         Dim wkAttr As String
         Dim m_Int As Regex
         Dim m_Str As Regex
-        Dim m0 As Match
-        Dim m1 As Match
+        Dim valueMatch As Match
+        Dim keyMatch As Match
         Dim m_key As String
 
         m_Int = New Regex("\d+")    '-- 数値にマッチ --
@@ -411,20 +411,19 @@ Public Class ExcelOutput
                         Case "attr"
 
                             ' An attr entry is a key followed by digits; "CNT20" sets a_cnt to 20.
-                            ' m1 takes the first run of non-digits and m0 the first run of digits.
                             ' wkAttr is not trimmed, so a space before the key leaves it unmatched
                             ' and ignored. A known key without digits makes CInt throw.
-                            m0 = m_Int.Match(wkAttr)
-                            m1 = m_Str.Match(wkAttr)
+                            valueMatch = m_Int.Match(wkAttr)
+                            keyMatch = m_Str.Match(wkAttr)
 
-                            m_key = m1.Value
+                            m_key = keyMatch.Value
                             Select Case m_key
                                 Case "DATA"
-                                    a_data = CInt(m0.Value)
+                                    a_data = CInt(valueMatch.Value)
                                 Case "CNT"
-                                    a_cnt = CInt(m0.Value)
+                                    a_cnt = CInt(valueMatch.Value)
                                 Case "ROW"
-                                    a_row = CInt(m0.Value)
+                                    a_row = CInt(valueMatch.Value)
                             End Select
                     End Select
                 Next
