@@ -270,13 +270,12 @@ Public Class ExcelOutput
             End If
 
             '-- 印刷 --
-            Dim pid As Integer
+            Dim hwnd As Integer
             ' For preview only, Excel's window is made topmost without being moved or resized, so
             ' the preview shows above the calling program.
             If execDiv = 1 Then
-                ' excel.Hwnd is a window handle, not a process id.
-                pid = excel.Hwnd
-                SetWindowPos(pid, HWND_TOPMOST, 0, 0, 0, 0, _
+                hwnd = excel.Hwnd
+                SetWindowPos(hwnd, HWND_TOPMOST, 0, 0, 0, 0, _
                              SWP_NOSIZE Or SWP_NOMOVE Or SWP_NOOWNERZORDER)
                 excel.Visible = True
             End If
