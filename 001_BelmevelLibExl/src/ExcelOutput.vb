@@ -466,7 +466,7 @@ Public Class ExcelOutput
         Dim dataWork As Object
 
         Dim reader As XmlReader
-        Dim datas As String
+        Dim record As String
 
         Dim m_Int As Regex
         Dim m0 As Match
@@ -482,8 +482,8 @@ Public Class ExcelOutput
                reader.LocalName = "detail" Or _
                reader.LocalName = "footer") Then
 
-                datas = reader.ReadString()
-                For Each a_data As String In datas.Split(CChar(delimiter))
+                record = reader.ReadString()
+                For Each field As String In record.Split(CChar(delimiter))
                     Select Case reader.LocalName
                         Case "header"
                             ' a_cnt is the number of detail records per page, so a header arriving
@@ -509,7 +509,7 @@ Public Class ExcelOutput
                             End If
 
                             range = sheet.Range(h_attr(h_Cnt))
-                            range.Value = a_data.Trim()
+                            range.Value = field.Trim()
 
                             Marshal.ReleaseComObject(range)
                             range = Nothing
@@ -547,7 +547,7 @@ Public Class ExcelOutput
                             ' counts the cells of the address from 1, so with a_row = 2 the fourth
                             ' record (r_Cnt = 3) goes to cell 7.
                             range = dataWork.Item(r_Cnt * a_row + 1)
-                            range.Value = a_data.Trim()
+                            range.Value = field.Trim()
 
                             Marshal.ReleaseComObject(dataWork)
                             dataWork = Nothing
@@ -570,7 +570,7 @@ Public Class ExcelOutput
                         ' which is the last filled page when they follow the details.
                         Case "footer"
                             range = sheet.Range(f_attr(f_Cnt))
-                            range.Value = a_data.Trim()
+                            range.Value = field.Trim()
                             Marshal.ReleaseComObject(range)
                             range = Nothing
 
