@@ -165,12 +165,6 @@ Public Class ExcelOutput
         Dim d_attr() As String = New String(0) {}
         Dim f_attr() As String = New String(0) {}
 
-        '-- 行繰返し用 --
-        Dim a_page As Integer = 0           '-- ヘダー数 --
-        Dim h_Cnt As Integer = 0
-        Dim d_Cnt As Integer = 0
-        Dim f_Cnt As Integer = 0
-
         '-- Excel --
         Dim excel As Object = Nothing
         Dim books As Object = Nothing
@@ -468,11 +462,7 @@ Public Class ExcelOutput
         Dim reader As XmlReader
         Dim record As String
 
-        Dim m_Int As Regex
-        Dim m0 As Match
         Dim r_Cnt As Integer = 0
-
-        m_Int = New Regex("\d+")    '-- 数値にマッチ --
 
         reader = XmlReader.Create(fileName)
         While (reader.Read())
@@ -539,8 +529,6 @@ Public Class ExcelOutput
                                 page = page + 1
                                 r_Cnt = 0
                             End If
-
-                            m0 = m_Int.Match(d_attr(d_Cnt))
 
                             dataWork = sheet.Range(d_attr(d_Cnt))
                             ' a_row is the number of worksheet rows one detail record takes. Item
@@ -634,11 +622,7 @@ Public Class ExcelOutput
         Dim top As Boolean
         Dim dataId As String = Nothing
 
-        Dim m_Int As Regex
-        Dim m0 As Match
         Dim r_Cnt As Integer = 0
-
-        m_Int = New Regex("\d+")    '-- 数値にマッチ --
 
         ' This mapping matches OpenXmlData, and the two lists must be kept in step.
         Select Case encod
@@ -723,8 +707,6 @@ Public Class ExcelOutput
                                 page = page + 1
                                 r_Cnt = 0
                             End If
-
-                            m0 = m_Int.Match(d_attr(d_Cnt))
 
                             dataWork = sheet.Range(d_attr(d_Cnt))
                             range = dataWork.Item(r_Cnt * a_row + 1)
